@@ -1110,8 +1110,7 @@ ENDFILE:
         Next
     End Sub
     Private Sub MenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
-        OpenFile.ShowDialog()
-        If OpenFile.FileName = "" Then
+        If OpenFile.ShowDialog() <> DialogResult.OK Then
             Exit Sub
         End If
         ParseCode(OpenFile.FileName)
