@@ -80,10 +80,10 @@ Public Class JobTests
     <Fact>
     Public Sub DropLoadsAListingOnTheWindowOrCodeListAndRefusesOtherFiles()
         Using App As New Ui
-            Ui.Drop(App.Form, Ui.Data("prog.ASM"))
-            Assert.Single(App.Messages)
-            Assert.Empty(App.CodeList.Items)
             Ui.Drop(App.Form, Ui.Data("prog.LST"))
+            Assert.Equal(ProgLines.Length, App.CodeList.Items.Count)
+            Ui.Drop(App.CodeList, Ui.Data("prog.ASM"))
+            Assert.Single(App.Messages)
             Assert.Equal(ProgLines.Length, App.CodeList.Items.Count)
             Ui.Drop(App.CodeList, Ui.Data("struct.LST"))
             Assert.Equal("; loop test", App.CodeList.Items(0))
