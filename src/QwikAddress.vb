@@ -305,9 +305,8 @@ INDEXINFILE:
                         LSTRowString = Trim(LSTRowString)
 
                         Temp2 = Trim(Temp2)
-                        ' Temp2 becomes the first field of the row plus its trailing space.
-                        ' Right(Temp2,3) is therefore the last two characters of that field and
-                        ' the space; for example, "00000020 " gives "20 ".
+                        ' Temp2 becomes the first field of the row plus its trailing space;
+                        ' trimmed, it is the variable's address, for example "00000020".
                         Temp2 = Strings.Left(Temp2, InStr(Temp2, " "))
                     End If
                     'Check if Macro row before flag check to add to variable array
@@ -323,12 +322,12 @@ INDEXINFILE:
                             LSTRowString = Strings.Left(LSTRowString, InStr(LSTRowString, ";", CompareMethod.Text))
                             LSTRowString = Trim(LSTRowString)
                             If LSTRowString.Length > 0 Then
-                                AddVariable(LSTRowString, Strings.Right(Temp2, 3))
+                                AddVariable(LSTRowString, Trim(Temp2))
                             End If
 
                         ElseIf Trim(LSTRowString).Length > 0 Then
                             'if comment adding code, add only item on line
-                            AddVariable(Trim(LSTRowString), Strings.Right(Temp2, 3))
+                            AddVariable(Trim(LSTRowString), Trim(Temp2))
                         End If
 MACROENDED:
                         GoTo LASTROWPROCESSED
@@ -423,7 +422,7 @@ LASTROWPROCESSED:
             ElseIf Trim(ASMRowString)(0) = ";" Then
                 'if comment line, add the comment row
                 AddCodeLine(ASMRowString, "N/A")
-            ElseIf InStr(LCase(ASMRowString), "macro", CompareMethod.Text) > 0 Then
+            ElseIf InStr(LCase(Split(ASMRowString, ";")(0)), "macro", CompareMethod.Text) > 0 Then
                 'macros are shown for reference at the top of the file
                 'do not have addresses, so nothing is shown in address array
                 While InStr(LCase(ASMRowString), "endm", CompareMethod.Text) = 0
@@ -434,7 +433,7 @@ LASTROWPROCESSED:
                 End While
                 AddCodeLine(ASMRowString, "N/A")
 
-            ElseIf InStr(LCase(ASMRowString), "cblock", CompareMethod.Text) > 0 Then
+            ElseIf InStr(LCase(Split(ASMRowString, ";")(0)), "cblock", CompareMethod.Text) > 0 Then
                 'cblocks are shown for reference at the top of the file
                 'do not have addresses, so nothing is shown in address array
                 While InStr(LCase(ASMRowString), "endc", CompareMethod.Text) = 0
@@ -459,7 +458,7 @@ LASTROWPROCESSED:
                             Chars(i) = " "
                         End If
                     Next
-                    If InStr(LCase(New String(Chars)), " equ ", CompareMethod.Text) > 0 Then
+                    If InStr(LCase(Split(New String(Chars), ";")(0)), " equ ", CompareMethod.Text) > 0 Then
                         AddCodeLine(ASMRowString, "N/A")
                         Continue While
                     End If
@@ -485,11 +484,15 @@ LASTROWPROCESSED:
                 If FoundASMInstruction = True Then
                     ' For a structured keyword, the listing is moved to the row that holds it. The
                     ' address is then taken from the row after that one.
-                    LSTRowString = LineInput(3)
-                    While InStr(LSTRowString, Instruction, CompareMethod.Text) = 0
+                    Try
                         LSTRowString = LineInput(3)
-                    End While
-                    LSTRowString = LineInput(3)
+                        While InStr(LSTRowString, Instruction, CompareMethod.Text) = 0
+                            LSTRowString = LineInput(3)
+                        End While
+                        LSTRowString = LineInput(3)
+                    Catch
+                        GoTo ENDFILE
+                    End Try
                     If ASMRowString.Length > 0 Then
                         ' A label line has a non-blank column 1 in the source and a non-space
                         ' first character in the listing. Its first token is recorded as a
@@ -603,7 +606,7 @@ LASTROWPROCESSED:
                     If ASMRowString.Length > 0 Then
                         If ASMRowString(0) <> " " And ASMRowString(0) <> vbTab And LSTRowString(0) <> " " Then
 
-                            Temp = Strings.Right(LSTRowString, LSTRowString.Length - CodeLineNumber + 1)
+                            Temp = Replace(ASMRowString, vbTab, " ")
                             If InStr(Temp, " ", CompareMethod.Text) > 0 Then
 
                                 AddFunction((Strings.Left(Temp, InStr(Temp, " ", CompareMethod.Text) - 1)), Strings.Left(LSTRowString, 6))
@@ -889,9 +892,9 @@ ENDFILE:
     End Sub
 
     ''' <summary>
-    ''' Both columns are Unique, so a repeated name or address makes Rows.Add throw
-    ''' ConstraintException. With nothing added, the table still gets one row with empty text, from
-    ''' the initial slot.
+    ''' The Name column is Unique, so a repeated name makes Rows.Add throw ConstraintException;
+    ''' variables may share an address. With nothing added, the table still gets one row with empty
+    ''' text, from the initial slot.
     ''' </summary>
     Private Sub MakeVariableTable()
         Dim nVariable As Integer
@@ -914,7 +917,7 @@ ENDFILE:
         Col1.ColumnName = "Address"
         Col1.AutoIncrement = False
         Col1.ReadOnly = False
-        Col1.Unique = True
+        Col1.Unique = False
         DataTable1.Columns.Add(Col1)
 
         myDataSet = New DataSet
@@ -989,7 +992,7 @@ ENDFILE:
         Col1.ColumnName = "Address"
         Col1.AutoIncrement = False
         Col1.ReadOnly = False
-        Col1.Unique = True
+        Col1.Unique = False
         DataTable1.Columns.Add(Col1)
 
         FunctionSet = New DataSet

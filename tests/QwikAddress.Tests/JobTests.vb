@@ -3,10 +3,12 @@ Imports System.IO
 Public Class JobTests
 
     Private Shared ReadOnly ProgLines() As String = {
-        "N/A|; blink test", "      |        list p=18f452", "N/A|        cblock 0x030", "N/A|        flags",
+        "N/A|; blink test", "      |        list p=18f452", "N/A|        cblock 0x130", "N/A|        flags",
         "N/A|        ticks", "N/A|        endc", "N/A|DELAY   equ 3", "000000|        org 0x0000",
         "000000|init    clrf flags", "000002|        movlw DELAY", "000004|wait    decfsz ticks, F",
-        "000006|        bra wait", "000008|        bsf flags, 0", "00000A|done    goto init", "MPASM |        end"}
+        "000006|        bra wait", "000008|        bsf flags, 0    ; no macro, cblock or equ here", "00000A|done    goto init",
+        "00000E|again", "00000E|spin    bra spin", "N/A|        cblock 0x130", "N/A|        scratch", "N/A|        endc",
+        "MPASM |        end"}
 
     <Fact>
     Public Sub StartShowsDeviceSFRsAndHelp()
@@ -24,8 +26,9 @@ Public Class JobTests
         Using App As New Ui
             App.Open(Ui.Data("prog.LST"))
             Assert.Equal(ProgLines, App.CodeLines())
-            Assert.Equal({"init=000000", "wait=000004", "done=00000A"}, App.Rows("DataGrid3"))
-            Assert.Equal({"flags=30 ", "ticks=31 "}, App.Rows("DataGrid1"))
+            ' A label on a line of its own keeps its name and may share its address with the next.
+            Assert.Equal({"init=000000", "wait=000004", "done=00000A", "again=00000E", "spin=00000E"}, App.Rows("DataGrid3"))
+            Assert.Equal({"flags=00000130", "ticks=00000131", "scratch=00000130"}, App.Rows("DataGrid1"))
             Assert.True(App.Menu(1, 1).Enabled)
             Assert.Empty(App.Messages)
         End Using

@@ -1,6 +1,6 @@
 ; blink test
         list p=18f452
-        cblock 0x030
+        cblock 0x130
         flags
         ticks
         endc
@@ -10,6 +10,11 @@ init    clrf flags
         movlw DELAY
 wait    decfsz ticks, F
         bra wait
-        bsf flags, 0
+        bsf flags, 0    ; no macro, cblock or equ here
 done    goto init
+again
+spin    bra spin
+        cblock 0x130
+        scratch
+        endc
         end
