@@ -40,10 +40,6 @@ Public Class QwikAddress
     ''' Each directive counts only when it is the first token of the listing text.
     ''' </summary>
     Dim ASMDirectives() As String = New String() {"__CONFIG", "LIST", "#include", "errorlevel"}
-    ''' <summary>
-    ''' ParseCode declares a local with this name, so column offsets computed there are not stored
-    ''' in this field.
-    ''' </summary>
     Dim CodeLineNumber As Integer
     Dim LSTLineNumber As Integer
     Dim CurrentLineNumber As Integer
@@ -84,7 +80,7 @@ Public Class QwikAddress
         Dim LSTRowString As String
         Dim ASMRowString As String
         Dim AddressStart As Integer
-        Dim CodeLineNumber As Integer
+        Dim SourceColumn As Integer
         Dim Instruction As String
         Dim LSTFileExists As Boolean = True
         Dim ASMFileExists As Boolean = True
@@ -269,12 +265,12 @@ INDEXINFILE:
                         AddressStart = InStr(LSTRowString, "0", CompareMethod.Text)
                         ' The position of ";" in the anchor row is the column where source text
                         ' starts in every listing row. Both passes slice rows from this column.
-                        CodeLineNumber = InStr(LSTRowString, ";", CompareMethod.Text)
+                        SourceColumn = InStr(LSTRowString, ";", CompareMethod.Text)
 
                         ' Example: for the row "   00005 ;hdr", the first "0" is at 4 and ";" is
                         ' at 10. Size is 10-4-1=5, Mid gives "00005", and NextLineNumber becomes
                         ' 6.
-                        Size = (CodeLineNumber - AddressStart - 1)
+                        Size = (SourceColumn - AddressStart - 1)
 
                         ' If the field is not a number, ReadFromSASM stays True and the anchor
                         ' search goes on with the next source line.
@@ -294,14 +290,14 @@ INDEXINFILE:
                 'parse uncommented lines
                 LSTRowString = LineInput(1)
                 Temp2 = LSTRowString
-                If LSTRowString.Length - CodeLineNumber > 0 Then
+                If LSTRowString.Length - SourceColumn > 0 Then
                     If InStr(LSTRowString, ";", CompareMethod.Text) > 0 Then
                         LSTRowString = Strings.Left(LSTRowString, InStr(LSTRowString, ";", CompareMethod.Text) - 1)
                     End If
-                    If LSTRowString.Length - CodeLineNumber > 0 Then
+                    If LSTRowString.Length - SourceColumn > 0 Then
                         ' Right(s, len-col+1) keeps the text from column col to the end. With a
                         ' length of 20 and col 10, that is the 11 characters at 10..20.
-                        LSTRowString = Strings.Right(LSTRowString, LSTRowString.Length - CodeLineNumber + 1)
+                        LSTRowString = Strings.Right(LSTRowString, LSTRowString.Length - SourceColumn + 1)
                         LSTRowString = Trim(LSTRowString)
 
                         Temp2 = Trim(Temp2)
@@ -499,7 +495,7 @@ LASTROWPROCESSED:
                         ' function at the listing row's first six characters.
                         If ASMRowString(0) <> " " And ASMRowString(0) <> vbTab And LSTRowString(0) <> " " Then
 
-                            Temp = Strings.Right(LSTRowString, LSTRowString.Length - CodeLineNumber + 1)
+                            Temp = Strings.Right(LSTRowString, LSTRowString.Length - SourceColumn + 1)
                             If InStr(Temp, " ", CompareMethod.Text) > 0 Then
 
                                 AddFunction((Strings.Left(Temp, InStr(Temp, " ", CompareMethod.Text) - 1)), Strings.Left(LSTRowString, 6))
@@ -521,7 +517,7 @@ LASTROWPROCESSED:
 
                     While StrCompNoWhite(ASMRowString, SearchString) = False Or (HitDirective = True)
                         ' Listing rows are read until one matches the source line with all spaces
-                        ' and tabs ignored. Only the text from column CodeLineNumber onward is
+                        ' and tabs ignored. Only the text from column SourceColumn onward is
                         ' compared. SearchString keeps its value between source lines, so a row
                         ' that already matches is not read again.
                         Try
@@ -536,8 +532,8 @@ LASTROWPROCESSED:
 
                             GoTo ENDFILE
                         End Try
-                        If (SearchString.Length) - CodeLineNumber + 1 >= 0 Then
-                            SearchString = Trim(Strings.Right(SearchString, SearchString.Length - CodeLineNumber + 1))
+                        If (SearchString.Length) - SourceColumn + 1 >= 0 Then
+                            SearchString = Trim(Strings.Right(SearchString, SearchString.Length - SourceColumn + 1))
                         End If
 
                         If TestNum > 10 Then
@@ -592,8 +588,8 @@ LASTROWPROCESSED:
                                 Catch
                                     GoTo ENDFILE
                                 End Try
-                                If (SearchString.Length) - CodeLineNumber + 1 >= 0 Then
-                                    SearchString = Trim(Strings.Right(SearchString, SearchString.Length - CodeLineNumber + 1))
+                                If (SearchString.Length) - SourceColumn + 1 >= 0 Then
+                                    SearchString = Trim(Strings.Right(SearchString, SearchString.Length - SourceColumn + 1))
 
                                 End If
 
