@@ -89,11 +89,11 @@ Public Class QwikAddress
         Dim Size As Integer
         Dim SearchString As String
         Dim Temp As String
-        Dim Temp2 As String
+        Dim VariableAddress As String
         Dim ReadFromSASM As Boolean = True
         Dim FirstLoopRun As Boolean = True
         Dim TestNum As Integer
-        Dim InMacroArea As Boolean = False
+        Dim InCblockArea As Boolean = False
         Dim FoundASMInstruction As Boolean = False
         Dim InstructionASMFound As Boolean = False
         Dim HitInstruction As Boolean = False
@@ -289,7 +289,7 @@ INDEXINFILE:
             Else
                 'parse uncommented lines
                 LSTRowString = LineInput(1)
-                Temp2 = LSTRowString
+                VariableAddress = LSTRowString
                 If LSTRowString.Length - SourceColumn > 0 Then
                     If InStr(LSTRowString, ";", CompareMethod.Text) > 0 Then
                         LSTRowString = Strings.Left(LSTRowString, InStr(LSTRowString, ";", CompareMethod.Text) - 1)
@@ -300,37 +300,37 @@ INDEXINFILE:
                         LSTRowString = Strings.Right(LSTRowString, LSTRowString.Length - SourceColumn + 1)
                         LSTRowString = Trim(LSTRowString)
 
-                        Temp2 = Trim(Temp2)
-                        ' Temp2 becomes the first field of the row plus its trailing space;
-                        ' trimmed, it is the variable's address, for example "00000020".
-                        Temp2 = Strings.Left(Temp2, InStr(Temp2, " "))
+                        VariableAddress = Trim(VariableAddress)
+                        ' VariableAddress becomes the first field of the row plus its trailing
+                        ' space; trimmed, it is the variable's address, for example "00000020".
+                        VariableAddress = Strings.Left(VariableAddress, InStr(VariableAddress, " "))
                     End If
-                    'Check if Macro row before flag check to add to variable array
-                    If InMacroArea = True Then
-                        'check for a macro ending
+                    'Check if cblock row before flag check to add to variable array
+                    If InCblockArea = True Then
+                        'check for a cblock ending
                         If InStr(LCase(LSTRowString), "endc", CompareMethod.Text) > 0 Then
                             ' endc is tested before recording, so the endc row never becomes a
                             ' variable. Any row that contains "endc" ends the area.
-                            InMacroArea = False
-                            GoTo MACROENDED
+                            InCblockArea = False
+                            GoTo CBLOCKENDED
                         End If
                         If InStr(LSTRowString, ";", CompareMethod.Text) > 0 Then
                             LSTRowString = Strings.Left(LSTRowString, InStr(LSTRowString, ";", CompareMethod.Text))
                             LSTRowString = Trim(LSTRowString)
                             If LSTRowString.Length > 0 Then
-                                AddVariable(LSTRowString, Trim(Temp2))
+                                AddVariable(LSTRowString, Trim(VariableAddress))
                             End If
 
                         ElseIf Trim(LSTRowString).Length > 0 Then
                             'if comment adding code, add only item on line
-                            AddVariable(Trim(LSTRowString), Trim(Temp2))
+                            AddVariable(Trim(LSTRowString), Trim(VariableAddress))
                         End If
-MACROENDED:
+CBLOCKENDED:
                         GoTo LASTROWPROCESSED
                     Else
-                        'check for start of macro
+                        'check for start of cblock
                         If (InStr(LCase(LSTRowString), "cblock", CompareMethod.Text) > 0) Then
-                            InMacroArea = True
+                            InCblockArea = True
                             GoTo LASTROWPROCESSED
                         End If
                     End If
