@@ -88,7 +88,7 @@ Public Class QwikAddress
         Dim RowNumber As Integer
         Dim Size As Integer
         Dim SearchString As String
-        Dim Temp As String
+        Dim LabelText As String
         Dim VariableAddress As String
         Dim ReadFromSASM As Boolean = True
         Dim FirstLoopRun As Boolean = True
@@ -495,13 +495,13 @@ LASTROWPROCESSED:
                         ' function at the listing row's first six characters.
                         If ASMRowString(0) <> " " And ASMRowString(0) <> vbTab And LSTRowString(0) <> " " Then
 
-                            Temp = Strings.Right(LSTRowString, LSTRowString.Length - SourceColumn + 1)
-                            If InStr(Temp, " ", CompareMethod.Text) > 0 Then
+                            LabelText = Strings.Right(LSTRowString, LSTRowString.Length - SourceColumn + 1)
+                            If InStr(LabelText, " ", CompareMethod.Text) > 0 Then
 
-                                AddFunction((Strings.Left(Temp, InStr(Temp, " ", CompareMethod.Text) - 1)), Strings.Left(LSTRowString, 6))
+                                AddFunction(Strings.Left(LabelText, InStr(LabelText, " ", CompareMethod.Text) - 1), Strings.Left(LSTRowString, 6))
 
                             Else
-                                AddFunction(Trim(Temp), Strings.Left(LSTRowString, 6))
+                                AddFunction(Trim(LabelText), Strings.Left(LSTRowString, 6))
                             End If
 
                         End If
@@ -602,13 +602,13 @@ LASTROWPROCESSED:
                     If ASMRowString.Length > 0 Then
                         If ASMRowString(0) <> " " And ASMRowString(0) <> vbTab And LSTRowString(0) <> " " Then
 
-                            Temp = Replace(ASMRowString, vbTab, " ")
-                            If InStr(Temp, " ", CompareMethod.Text) > 0 Then
+                            LabelText = Replace(ASMRowString, vbTab, " ")
+                            If InStr(LabelText, " ", CompareMethod.Text) > 0 Then
 
-                                AddFunction((Strings.Left(Temp, InStr(Temp, " ", CompareMethod.Text) - 1)), Strings.Left(LSTRowString, 6))
+                                AddFunction(Strings.Left(LabelText, InStr(LabelText, " ", CompareMethod.Text) - 1), Strings.Left(LSTRowString, 6))
 
                             Else
-                                AddFunction(Trim(Temp), Strings.Left(LSTRowString, 6))
+                                AddFunction(Trim(LabelText), Strings.Left(LSTRowString, 6))
 
                             End If
 
