@@ -553,8 +553,8 @@ LASTROWPROCESSED:
 
                     If Trim(SearchString).Length <> 0 Then
                         ' A directive counts only as the first token. A hit inside a longer word
-                        ' fails the equality test below. The token kept at 497 still has its
-                        ' trailing space, which 499 trims off.
+                        ' fails the equality test below. The token kept there still has its
+                        ' trailing space, which that test trims off.
                         For Each ASMItem As String In ASMDirectives
                             'strip comments before searching for directive
                             If InStr(SearchString, ASMItem, CompareMethod.Text) > 0 Then
