@@ -1,6 +1,6 @@
 Imports System.IO
 
-Public Class JobTests
+Public Class QwikAddressTests
 
     Private Shared ReadOnly ProgLines() As String = {
         "N/A|; blink test", "      |        list p=18f452", "N/A|        cblock 0x130", "N/A|        flags",
