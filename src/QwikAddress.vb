@@ -15,7 +15,7 @@ Public Class QwikAddress
 
 #Region " Private Member Declarations "
 
-    Dim myDataSet As DataSet
+    Dim VariableSet As DataSet
     Dim SFRDataSet As DataSet
     Dim FunctionSet As DataSet
     Private Const FromAddress As Integer = 1
@@ -916,8 +916,8 @@ ENDFILE:
         Col1.Unique = False
         DataTable1.Columns.Add(Col1)
 
-        myDataSet = New DataSet
-        myDataSet.Tables.Add(DataTable1)
+        VariableSet = New DataSet
+        VariableSet.Tables.Add(DataTable1)
         Dim Row1 As DataRow
 
         'Fill the "Variables" data table with data then add 2 columns
@@ -1009,7 +1009,7 @@ ENDFILE:
 
     Private Sub BindToDataGrid()
         'Bind the data grid to the data view
-        DataGrid1.SetDataBinding(myDataSet, "Variables")
+        DataGrid1.SetDataBinding(VariableSet, "Variables")
 
     End Sub
 
