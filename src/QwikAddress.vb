@@ -18,7 +18,7 @@ Public Class QwikAddress
     Dim VariableSet As DataSet
     Dim SFRDataSet As DataSet
     Dim FunctionSet As DataSet
-    Private Const FromAddress As Integer = 1
+    Friend Const FromAddress As Integer = 1
     Private Const FindText As Integer = 2
     Dim VariableArray() As String = New String(0) {}
     Dim VariableAddressArray() As String = New String(0) {}

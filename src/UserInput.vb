@@ -12,7 +12,6 @@ Public Class UserInput
 
     Dim myOwner As QwikAddress
     Dim myMode As Integer
-    Private Const FromAddress As Integer = 1
 
 #End Region
 
@@ -31,7 +30,7 @@ Public Class UserInput
     End Sub
 
     Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
-        If myMode = FromAddress Then
+        If myMode = QwikAddress.FromAddress Then
             myOwner.myFindAddress(InputTextBox.Text)
         End If
     End Sub
